@@ -244,14 +244,14 @@ Partial Public Class Form1
         fileToolStripMenuItem.Text = "&File"
 
         openToolStripMenuItem.Text = "Open"
-        openToolStripMenuItem.Image = Image.FromFile(path & "\Icon\foldericon.bmp")
+        openToolStripMenuItem.Image = Image.FromFile(path & "/Icon/foldericon.bmp")
         folderToolStripMenuItem.Text = "Select Directory"
         closeToolStripMenuItem.Text = "Close Image"
         ' Image and text commands start disabled. fileopen and OCRtool_Click enable them once
         ' there is something to act on.
         closeToolStripMenuItem.Enabled = False
         Save.Text = "Save TextFile"
-        Save.Image = Image.FromFile(path & "\Icon\saveicon.bmp")
+        Save.Image = Image.FromFile(path & "/Icon/saveicon.bmp")
         Save.Enabled = False
         Propertise.Text = "Propertise"
         Propertise.Enabled = False
@@ -295,7 +295,7 @@ Partial Public Class Form1
         ToolsToolStripMenuItem.DropDownItems.AddRange(New ToolStripMenuItem() {OCRtool, OCRtoolima})
         ToolsToolStripMenuItem.Text = "&Tools"
         OCRtool.Text = "Convert To Text"
-        OCRtool.Image = Image.FromFile(path & "\Icon\toolcu.gif")
+        OCRtool.Image = Image.FromFile(path & "/Icon/toolcu.gif")
         OCRtool.Enabled = False
         OCRtoolima.Text = "Convert text with image"
         OCRtoolima.Enabled = False
@@ -321,13 +321,13 @@ Partial Public Class Form1
         stripcomboBox1.Enabled = False
 
         ' Toolkit Icons Path 
-        stripButtonOpen.Image = Image.FromFile(path & "\Icon\foldericon.bmp")
+        stripButtonOpen.Image = Image.FromFile(path & "/Icon/foldericon.bmp")
         stripButtonOpen.Text = "Open"
-        stripButtonSave.Image = Image.FromFile(path & "\Icon\saveicon.bmp")
+        stripButtonSave.Image = Image.FromFile(path & "/Icon/saveicon.bmp")
         stripButtonSave.Text = "Save text"
-        stripButtonFullview.Image = Image.FromFile(path & "\Icon\strechicon.bmp")
+        stripButtonFullview.Image = Image.FromFile(path & "/Icon/strechicon.bmp")
         stripButtonFullview.Text = "Fit to screen"
-        stripButtonNormalview.Image = Image.FromFile(path & "\Icon\realicon.bmp")
+        stripButtonNormalview.Image = Image.FromFile(path & "/Icon/realicon.bmp")
         stripButtonNormalview.Text = "Normal view"
         stripcomboBox1.Text = "Select Language"
         stripcomboBox1.Items.AddRange(New Object() {"System Default", "English", "Spanish", "French"})
@@ -578,10 +578,10 @@ Partial Public Class Form1
                 Print.Enabled = True
 
 
-                ' InStrRev is 1-based and Substring is 0-based, so this skips the backslash. For
+                ' InStrRev is 1-based and Substring is 0-based, so this skips the separator. For
                 ' "C:\scans\page.jpg", InStrRev gives 9 and Substring(9) gives "page.jpg". With no
-                ' backslash, InStrRev gives 0 and the whole name is kept.
-                strplace = InStrRev(openFileName, "\")
+                ' separator, InStrRev gives 0 and the whole name is kept.
+                strplace = InStrRev(openFileName, System.IO.Path.DirectorySeparatorChar)
                 fl = openFileName.Substring(strplace)
                 Nametextwindow.Text = fl & " - Rtf Text"
                 Nametextwindow.Visible = True
@@ -589,7 +589,7 @@ Partial Public Class Form1
 
                 ' Paste is enabled only if the clipboard holds text at this moment. Later
                 ' clipboard changes do not update it.
-                If System.Windows.Forms.Clipboard.GetDataObject().GetDataPresent(DataFormats.Text) Then
+                If System.Windows.Forms.Clipboard.ContainsData(DataFormats.Text) Then
                     Pasteedit.Enabled = True
                 End If
 
@@ -977,7 +977,7 @@ Partial Public Class Form1
 
 
     Private Sub cmPaste_Click(ByVal sender As Object, ByVal e As EventArgs) Handles cmPaste.Click
-        If System.Windows.Forms.Clipboard.GetDataObject().GetDataPresent(DataFormats.Text) Then
+        If System.Windows.Forms.Clipboard.ContainsData(DataFormats.Text) Then
             ' Moving the caret to the end of the selection makes the paste insert after the
             ' selected text instead of replacing it. A selection at 5 of length 3 pastes at 8.
             richTextBox1.SelectionStart = richTextBox1.SelectionStart + richTextBox1.SelectionLength
@@ -1088,7 +1088,7 @@ Partial Public Class Form1
     End Sub
 
     Private Sub Pasteedit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Pasteedit.Click
-        If System.Windows.Forms.Clipboard.GetDataObject().GetDataPresent(DataFormats.Text) Then
+        If System.Windows.Forms.Clipboard.ContainsData(DataFormats.Text) Then
             ' Moving the caret to the end of the selection makes the paste insert after the
             ' selected text instead of replacing it.
             richTextBox1.SelectionStart = richTextBox1.SelectionStart + richTextBox1.SelectionLength
@@ -1155,6 +1155,14 @@ Partial Public Class Form1
 
     End Sub
 
+    ''' <summary>
+    ''' Selects the match whose index richTextBox1.Find returned, as Windows does itself and Mono
+    ''' does not. -1, no match, leaves the selection empty.
+    ''' </summary>
+    Private Sub selectFound(ByVal index As Integer)
+        If index <> -1 Then richTextBox1.Select(index, textBox1.Text.Length)
+    End Sub
+
     Public Sub findButton_Click(ByVal sender As Object, ByVal e As EventArgs) Handles findButton.Click
         Try
             ' Clearing the selection first matters: when Find returns -1 it leaves the selection
@@ -1165,25 +1173,25 @@ Partial Public Class Form1
             ' Search and Select the first occurrence of text entered in textbox1
             If Not textBox1.Text Is Nothing Then
                 If checkBox1.Checked = True And checkBox2.Checked = False Then
-                    richTextBox1.Find(textBox1.Text, RichTextBoxFinds.MatchCase)
+                    selectFound(richTextBox1.Find(textBox1.Text, RichTextBoxFinds.MatchCase))
                     richTextBox1.Select()
                     If richTextBox1.SelectionLength = 0 Then
                         MsgBox(textBox1.Text & " not found")
                     End If
                 ElseIf checkBox1.Checked = False And checkBox2.Checked = True Then
-                    richTextBox1.Find(textBox1.Text, RichTextBoxFinds.WholeWord)
+                    selectFound(richTextBox1.Find(textBox1.Text, RichTextBoxFinds.WholeWord))
                     richTextBox1.Select()
                     If richTextBox1.SelectionLength = 0 Then
                         MsgBox(textBox1.Text & " not found")
                     End If
                 ElseIf checkBox1.Checked = True And checkBox2.Checked = True Then
-                    richTextBox1.Find(textBox1.Text, RichTextBoxFinds.None)
+                    selectFound(richTextBox1.Find(textBox1.Text, RichTextBoxFinds.None))
                     richTextBox1.Select()
                     If richTextBox1.SelectionLength = 0 Then
                         MsgBox(textBox1.Text & " not found")
                     End If
                 Else
-                    richTextBox1.Find(textBox1.Text)
+                    selectFound(richTextBox1.Find(textBox1.Text))
                     richTextBox1.Select()
                     If richTextBox1.SelectionLength = 0 Then
                         MsgBox(textBox1.Text & " not found")
@@ -1214,25 +1222,25 @@ Partial Public Class Form1
             'Searches for the text entered in the textbox1 
             If Not textBox1.Text Is Nothing Then
                 If checkBox1.Checked = True And checkBox2.Checked = False Then
-                    richTextBox1.Find(textBox1.Text, 0, selectStart, RichTextBoxFinds.Reverse)
+                    selectFound(richTextBox1.Find(textBox1.Text, 0, selectStart, RichTextBoxFinds.Reverse))
                     richTextBox1.Select()
                     If richTextBox1.SelectionLength = 0 Then
                         MsgBox(textBox1.Text & " not found")
                     End If
                 ElseIf checkBox1.Checked = False And checkBox2.Checked = True Then
-                    richTextBox1.Find(textBox1.Text, 0, selectStart, RichTextBoxFinds.Reverse)
+                    selectFound(richTextBox1.Find(textBox1.Text, 0, selectStart, RichTextBoxFinds.Reverse))
                     richTextBox1.Select()
                     If richTextBox1.SelectionLength = 0 Then
                         MsgBox(textBox1.Text & " not found")
                     End If
                 ElseIf checkBox1.Checked = True And checkBox2.Checked = True Then
-                    richTextBox1.Find(textBox1.Text, 0, selectStart, RichTextBoxFinds.Reverse)
+                    selectFound(richTextBox1.Find(textBox1.Text, 0, selectStart, RichTextBoxFinds.Reverse))
                     richTextBox1.Select()
                     If richTextBox1.SelectionLength = 0 Then
                         MsgBox(textBox1.Text & " not found")
                     End If
                 Else
-                    richTextBox1.Find(textBox1.Text, 0, selectStart, RichTextBoxFinds.Reverse)
+                    selectFound(richTextBox1.Find(textBox1.Text, 0, selectStart, RichTextBoxFinds.Reverse))
                     richTextBox1.Select()
                     If richTextBox1.SelectionLength = 0 Then
                         MsgBox(textBox1.Text & " not found")
@@ -1262,25 +1270,25 @@ Partial Public Class Form1
             'Searches for the text entered in the textbox1
             If Not textBox1.Text Is Nothing Then
                 If checkBox1.Checked = True And checkBox2.Checked = False Then
-                    richTextBox1.Find(textBox1.Text, selectStart, RichTextBoxFinds.MatchCase)
+                    selectFound(richTextBox1.Find(textBox1.Text, selectStart, RichTextBoxFinds.MatchCase))
                     richTextBox1.Select()
                     If richTextBox1.SelectionLength = 0 Then
                         MsgBox(textBox1.Text & " not found")
                     End If
                 ElseIf checkBox1.Checked = False And checkBox2.Checked = True Then
-                    richTextBox1.Find(textBox1.Text, selectStart, RichTextBoxFinds.WholeWord)
+                    selectFound(richTextBox1.Find(textBox1.Text, selectStart, RichTextBoxFinds.WholeWord))
                     richTextBox1.Select()
                     If richTextBox1.SelectionLength = 0 Then
                         MsgBox(textBox1.Text & " not found")
                     End If
                 ElseIf checkBox1.Checked = True And checkBox2.Checked = True Then
-                    richTextBox1.Find(textBox1.Text, selectStart, RichTextBoxFinds.None)
+                    selectFound(richTextBox1.Find(textBox1.Text, selectStart, RichTextBoxFinds.None))
                     richTextBox1.Select()
                     If richTextBox1.SelectionLength = 0 Then
                         MsgBox(textBox1.Text & " not found")
                     End If
                 Else
-                    richTextBox1.Find(textBox1.Text, selectStart, RichTextBoxFinds.None)
+                    selectFound(richTextBox1.Find(textBox1.Text, selectStart, RichTextBoxFinds.None))
                     richTextBox1.Select()
                     If richTextBox1.SelectionLength = 0 Then
                         MsgBox(textBox1.Text & " not found")

@@ -32,10 +32,10 @@ Public Class Properties
 
         Me.fileLabel.Location = New Point(5, 15)
         Me.fileLabel.Size = New Size(500, 17)
-        ' InStrRev gives the 1-based position of the last "\" (0 if none), so the 0-based
+        ' InStrRev gives the 1-based position of the last separator (0 if none), so the 0-based
         ' Substring starts just after it. For "C:\a\b.jpg" the position is 5 and the name is
-        ' "b.jpg". With no "\", the whole path is shown.
-        Form1.strplace = InStrRev(Form1.openFileName, "\")
+        ' "b.jpg". With no separator, the whole path is shown.
+        Form1.strplace = InStrRev(Form1.openFileName, System.IO.Path.DirectorySeparatorChar)
         Form1.fl = Form1.openFileName.Substring(Form1.strplace)
         fileLabel.Text = "File Name: " + Form1.fl
 
