@@ -27,8 +27,8 @@ Public Module Driver
     Public Function Run(ByVal steps As Action(Of jpgText.Form1), ByVal ParamArray answers As String()) As jpgText.Form1
         If ui Is Nothing Then
             ui = New System.Threading.Thread(Sub()
-                                                 For Each item In work.GetConsumingEnumerable()
-                                                     item()
+                                                 For Each job In work.GetConsumingEnumerable()
+                                                     job()
                                                  Next
                                              End Sub)
             ui.IsBackground = True
@@ -140,10 +140,35 @@ Public Module Driver
         Return parent.Controls.OfType(Of Button).Concat(parent.Controls.Cast(Of Control).SelectMany(Function(c) Buttons(c)))
     End Function
 
-    ''' <summary>Clicks a menu item of the main window's menu bar, e.g. Menu(main, "File", "Open").</summary>
-    Public Sub Menu(ByVal main As Form, ByVal top As String, ByVal item As String)
-        Dim bar = main.Controls.OfType(Of MenuStrip).Single()
-        Dim menu = CType(bar.Items.Cast(Of ToolStripItem).Single(Function(i) i.Text = top), ToolStripMenuItem)
-        menu.DropDownItems.Cast(Of ToolStripItem).Single(Function(i) i.Text = item).PerformClick()
-    End Sub
+    ''' <summary>An item of the main window's menu bar, e.g. Item(main, "File", "Open").</summary>
+    Public Function Item(ByVal main As Form, ByVal top As String, ByVal name As String) As ToolStripItem
+        Dim menu = main.Controls.OfType(Of MenuStrip).Single().Items.Cast(Of ToolStripMenuItem).Single(Function(i) i.Text = "&" & top)
+        Return menu.DropDownItems.Cast(Of ToolStripItem).Single(Function(i) i.Text = name)
+    End Function
+
+    ''' <summary>An item of the main window's tool strip, by its text.</summary>
+    Public Function Tool(ByVal main As Form, ByVal name As String) As ToolStripItem
+        Dim strip = main.Controls.OfType(Of ToolStrip).Single(Function(t) Not TypeOf t Is MenuStrip)
+        Return strip.Items.Cast(Of ToolStripItem).Single(Function(i) i.Text = name)
+    End Function
+
+    ''' <summary>Makes a scanned page with one line of text at the given resolution.</summary>
+    Public Function Page(ByVal name As String, ByVal ppi As Integer, ByVal text As String) As String
+        Dim file = IO.Path.Combine(IO.Path.GetTempPath(), name)
+        Using scan As New Bitmap(1600, 300)
+            scan.SetResolution(ppi, ppi)
+            Using g = Graphics.FromImage(scan), font As New Font(FontFamily.GenericSansSerif, 60, GraphicsUnit.Pixel)
+                g.Clear(Color.White)
+                g.DrawString(text, font, Brushes.Black, 40, 100)
+            End Using
+            scan.Save(file, Imaging.ImageFormat.Jpeg)
+        End Using
+        ' libgdiplus writes no density: the JFIF header gets it in dots per inch, as a scanner's has.
+        Dim bytes = IO.File.ReadAllBytes(file)
+        bytes(13) = 1
+        bytes(14) = ppi \ 256 : bytes(16) = ppi \ 256
+        bytes(15) = ppi Mod 256 : bytes(17) = ppi Mod 256
+        IO.File.WriteAllBytes(file, bytes)
+        Return file
+    End Function
 End Module
