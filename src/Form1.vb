@@ -872,7 +872,7 @@ Partial Public Class Form1
 
     Private Sub Nameimagewindow_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Nameimagewindow.Click
         Try
-            Form4.Focus()
+            Form4.Activate()
         Catch myexception As Exception
             MsgBox(myexception.ToString)
         End Try
@@ -880,7 +880,7 @@ Partial Public Class Form1
 
     Private Sub Nametextwindow_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Nametextwindow.Click
         Try
-            form2.Focus()
+            form2.Activate()
         Catch myexception As Exception
             MsgBox(myexception.ToString)
         End Try

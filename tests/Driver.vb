@@ -77,6 +77,9 @@ Public Module Driver
             starter.Start()
             app.Run(New String() {})
             starter.Dispose()
+            For Each remaining In Application.OpenForms.Cast(Of Form).ToList()
+                remaining.Dispose()
+            Next
         End Using
         If failure IsNot Nothing Then System.Runtime.ExceptionServices.ExceptionDispatchInfo.Capture(failure).Throw()
         Return jpgText.My.MyProject.Forms.m_Form1
@@ -151,6 +154,13 @@ Public Module Driver
         Dim strip = main.Controls.OfType(Of ToolStrip).Single(Function(t) Not TypeOf t Is MenuStrip)
         Return strip.Items.Cast(Of ToolStripItem).Single(Function(i) i.Text = name)
     End Function
+
+    ''' <summary>Opens a page, chooses English and converts it; the steps then go on.</summary>
+    Public Sub Converted(ByVal main As jpgText.Form1)
+        Item(main, "File", "Open").PerformClick()
+        CType(Tool(main, "Select Language"), ToolStripComboBox).SelectedItem = "English"
+        Item(main, "Tools", "Convert To Text").PerformClick()
+    End Sub
 
     ''' <summary>Makes a scanned page with one line of text at the given resolution.</summary>
     Public Function Page(ByVal name As String, ByVal ppi As Integer, ByVal text As String) As String

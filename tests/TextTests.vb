@@ -1,11 +1,4 @@
 Public Class TextTests
-    ''' <summary>Opens a page, chooses English and converts it; the steps then go on.</summary>
-    Public Sub Converted(ByVal main As jpgText.Form1)
-        Item(main, "File", "Open").PerformClick()
-        CType(Tool(main, "Select Language"), ToolStripComboBox).SelectedItem = "English"
-        Item(main, "Tools", "Convert To Text").PerformClick()
-    End Sub
-
     <Fact>
     Public Sub ConvertPutsThePageWordsInTheTextWindow()
         Run(Sub(main)
