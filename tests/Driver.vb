@@ -88,8 +88,8 @@ Public Module Driver
     Private answering As Boolean
 
     ''' <summary>
-    ''' Answers the topmost modal dialog with the next reply. The click is posted, so that a dialog
-    ''' it opens in turn finds this timer free again.
+    ''' Answers the topmost modal dialog with the next reply. The click comes from a timer of its
+    ''' own, so that a dialog it opens in turn finds this timer free again.
     ''' </summary>
     Private Sub Answer(ByVal sender As Object, ByVal e As EventArgs)
         Dim dialog As Form = Nothing
@@ -101,8 +101,10 @@ Public Module Driver
         Dim reply As String = If(replies.Count > 0, replies.Dequeue(), Nothing)
         Dim owner As Object = Field(dialog, "owner")
         Seen.Add(If(Field(dialog, "msgbox_text"), String.Join(" ", Texts(dialog))))
-        dialog.BeginInvoke(New MethodInvoker(
+        Dim click As New Timer With {.Interval = 1}
+        AddHandler click.Tick,
             Sub()
+                click.Dispose()
                 answering = False
                 Try
                     If TypeOf owner Is FileDialog AndAlso reply IsNot Nothing Then
@@ -121,7 +123,8 @@ Public Module Driver
                 Catch ex As Exception
                     Seen.Add(ex.ToString)
                 End Try
-            End Sub))
+            End Sub
+        click.Start()
     End Sub
 
     ''' <summary>A private field of Mono's dialog classes, or Nothing.</summary>

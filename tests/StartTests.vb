@@ -26,4 +26,27 @@ Public Class StartTests
         Assert.False(ran)
         Assert.Contains("The system could not start the specified report using Internet Explorer.", Said)
     End Sub
+
+    <Fact>
+    Public Sub SelectDirectoryGoesOnToOpenInThatFolder()
+        Dim folder = IO.Directory.CreateDirectory(IO.Path.Combine(IO.Path.GetTempPath(), "scans")).FullName
+        Dim file = IO.Path.Combine(folder, "folder.jpg")
+        IO.File.Copy(Page("folder.jpg", 300, "Folder"), file, True)
+        Run(Sub(main)
+                Item(main, "File", "Select Directory").PerformClick()
+                Assert.Equal(file, main.openFileName)
+            End Sub, "Try", folder, file)
+        Assert.Contains(" scans ", Said.Split(CChar(vbLf))(2))
+    End Sub
+
+    <Fact>
+    Public Sub RightClickOnTheMainWindowOffersWhatsThis()
+        Dim items As String = Nothing
+        Run(Sub(main)
+                main.ContextMenuStrip.Show(main, New Point(100, 100))
+                items = String.Join(",", main.ContextMenuStrip.Items.Cast(Of ToolStripItem).Select(Function(i) i.Text))
+                main.ContextMenuStrip.Close()
+            End Sub, "Try")
+        Assert.Equal("What's This", items)
+    End Sub
 End Class
