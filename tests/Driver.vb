@@ -1,5 +1,3 @@
-Imports System.Reflection
-
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
 ''' <summary>
@@ -131,14 +129,14 @@ Public Module Driver
     Public Function Field(ByVal target As Object, ByVal name As String) As Object
         Dim type As Type = target.GetType()
         Do While type IsNot Nothing
-            Dim found = type.GetField(name, BindingFlags.Instance Or BindingFlags.NonPublic)
+            Dim found = type.GetField(name, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
             If found IsNot Nothing Then Return found.GetValue(target)
             type = type.BaseType
         Loop
         Return Nothing
     End Function
 
-    Public Function Texts(ByVal parent As Control) As IEnumerable(Of String)
+    Private Function Texts(ByVal parent As Control) As IEnumerable(Of String)
         Return {parent.Text}.Concat(parent.Controls.Cast(Of Control).SelectMany(Function(c) Texts(c)))
     End Function
 
