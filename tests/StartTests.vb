@@ -29,14 +29,15 @@ Public Class StartTests
 
     <Fact>
     Public Sub SelectDirectoryGoesOnToOpenInThatFolder()
-        Dim folder = IO.Directory.CreateDirectory(IO.Path.Combine(IO.Path.GetTempPath(), "scans")).FullName
+        Dim name = IO.Path.GetRandomFileName()
+        Dim folder = IO.Directory.CreateDirectory(IO.Path.Combine(IO.Path.GetTempPath(), name)).FullName
         Dim file = IO.Path.Combine(folder, "folder.jpg")
         IO.File.Copy(Page("folder.jpg", 300, "Folder"), file, True)
         Run(Sub(main)
                 Item(main, "File", "Select Directory").PerformClick()
                 Assert.Equal(file, main.openFileName)
             End Sub, "Try", folder, file)
-        Assert.Contains(" scans ", Said.Split(CChar(vbLf))(2))
+        Assert.Contains(" " & name & " ", Said.Split(CChar(vbLf))(2))
     End Sub
 
     <Fact>
