@@ -421,8 +421,8 @@ Partial Public Class Form1
                     fileOpened = False
                 Finally
                     ' Runs on success and failure alike, so MODI does not keep the document open
-                    ' between steps.
-                    miDoc.Close(False)
+                    ' between steps. A load that failed before OCR() has no document to close.
+                    If miDoc IsNot Nothing Then miDoc.Close(False)
                     img = Nothing
                 End Try
 

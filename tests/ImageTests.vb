@@ -23,12 +23,11 @@ Public Class ImageTests
         IO.File.WriteAllText(text, "no image")
         Run(Sub(main)
                 Item(main, "File", "Open").PerformClick()
-                Item(main, "File", "Close Image").PerformClick()
-                Item(main, "File", "Open").PerformClick()
                 Assert.False(Item(main, "File", "Close Image").Enabled)
-            End Sub, "Try", low, "OK", text)
-        Assert.Contains("For Better results the image should be scanned more than 200X200 ppi", Said)
-        Assert.Contains("An error occurred while attempting to load the file.", Said)
+                Item(main, "File", "Open").PerformClick()
+                Assert.Equal(low, Item(main, "Window", low).Text)
+            End Sub, "Try", text, "OK", low)
+        Assert.Matches("(?s)An error occurred while attempting to load the file\..*For Better results the image should be scanned more than 200X200 ppi", Said)
     End Sub
 End Class
 
