@@ -380,7 +380,7 @@ Partial Public Class Form1
                     ' The picture box only exists after pictureForm creates it, so the window must
                     ' be built before the image is assigned.
                     pictureForm()
-                    picturebox1.Image = Image.FromStream(fs)
+                    picturebox1.Image = New Bitmap(Image.FromStream(fs))
                     picturebox1.Size = New Size(My.Computer.Screen.WorkingArea.Width, My.Computer.Screen.WorkingArea.Height)
                     picturebox1.SizeMode = PictureBoxSizeMode.AutoSize
                     fs.Dispose()
@@ -418,6 +418,7 @@ Partial Public Class Form1
 
                 Catch myException As Exception
                     MessageBox.Show("An error occurred while attempting to load the file. The error is:" & System.Environment.NewLine & myException.ToString & System.Environment.NewLine)
+                    If fs IsNot Nothing Then fs.Dispose()
                     fileOpened = False
                 Finally
                     ' Runs on success and failure alike, so MODI does not keep the document open
@@ -450,7 +451,7 @@ Partial Public Class Form1
         saveFileDialog1.DefaultExt = ".rtf"
         saveFileDialog1.Filter = "RTF Files (*.rtf)|*.rtf"
         saveFileDialog1.Title = "Save an Text File"
-        saveFileDialog1.ShowDialog()
+        If saveFileDialog1.ShowDialog() <> Windows.Forms.DialogResult.OK Then Exit Sub
 
         ' If the file name is not an empty string open it for saving.
         If saveFileDialog1.FileName <> "" Then
@@ -808,6 +809,7 @@ Partial Public Class Form1
             ' the file.
             stripcomboBox1.SelectedItem = Nothing
             stripcomboBox1.Text = "Select Language"
+            If bitmap2 IsNot Nothing Then bitmap2.Dispose()
             bitmap2 = Nothing
             imV = True
 
@@ -1137,11 +1139,11 @@ Partial Public Class Form1
     Public Sub textBox1_TextChanged(ByVal sender As Object, ByVal e As EventArgs) Handles textBox1.TextChanged
 
         Try
-            If Not textBox1.Text Is Nothing Then
+            If textBox1.Text <> "" Then
                 findButton.Enabled = True
                 nextButton.Enabled = True
                 previousButton.Enabled = True
-            ElseIf textBox1.Text Is Nothing Then
+            ElseIf textBox1.Text = "" Then
                 findButton.Enabled = False
                 nextButton.Enabled = False
                 previousButton.Enabled = False
@@ -1185,7 +1187,7 @@ Partial Public Class Form1
                         MsgBox(textBox1.Text & " not found")
                     End If
                 ElseIf checkBox1.Checked = True And checkBox2.Checked = True Then
-                    selectFound(richTextBox1.Find(textBox1.Text, RichTextBoxFinds.None))
+                    selectFound(richTextBox1.Find(textBox1.Text, RichTextBoxFinds.MatchCase Or RichTextBoxFinds.WholeWord))
                     richTextBox1.Select()
                     If richTextBox1.SelectionLength = 0 Then
                         MsgBox(textBox1.Text & " not found")
@@ -1212,9 +1214,9 @@ Partial Public Class Form1
     Public Sub previousButton_Click(ByVal sender As Object, ByVal e As EventArgs) Handles previousButton.Click
         Dim selectStart As Integer
         Try
-            ' With a match at 10 of length 4, this gives 6, and the reverse search below covers
-            ' characters 0 to 6.
-            selectStart = richTextBox1.SelectionStart - richTextBox1.SelectionLength ' Saves the start location for the search
+            ' With a match at 10, the reverse search below covers characters 0 to 10, so a match
+            ' that ends right where this one starts is still found.
+            selectStart = richTextBox1.SelectionStart ' Saves the start location for the search
             ' Clearing the selection here lets the zero-length check below detect a miss.
             richTextBox1.SelectionLength = 0 ' Clears any text highlighted
             richTextBox1.Focus()
@@ -1222,19 +1224,19 @@ Partial Public Class Form1
             'Searches for the text entered in the textbox1 
             If Not textBox1.Text Is Nothing Then
                 If checkBox1.Checked = True And checkBox2.Checked = False Then
-                    selectFound(richTextBox1.Find(textBox1.Text, 0, selectStart, RichTextBoxFinds.Reverse))
+                    selectFound(richTextBox1.Find(textBox1.Text, 0, selectStart, RichTextBoxFinds.MatchCase Or RichTextBoxFinds.Reverse))
                     richTextBox1.Select()
                     If richTextBox1.SelectionLength = 0 Then
                         MsgBox(textBox1.Text & " not found")
                     End If
                 ElseIf checkBox1.Checked = False And checkBox2.Checked = True Then
-                    selectFound(richTextBox1.Find(textBox1.Text, 0, selectStart, RichTextBoxFinds.Reverse))
+                    selectFound(richTextBox1.Find(textBox1.Text, 0, selectStart, RichTextBoxFinds.WholeWord Or RichTextBoxFinds.Reverse))
                     richTextBox1.Select()
                     If richTextBox1.SelectionLength = 0 Then
                         MsgBox(textBox1.Text & " not found")
                     End If
                 ElseIf checkBox1.Checked = True And checkBox2.Checked = True Then
-                    selectFound(richTextBox1.Find(textBox1.Text, 0, selectStart, RichTextBoxFinds.Reverse))
+                    selectFound(richTextBox1.Find(textBox1.Text, 0, selectStart, RichTextBoxFinds.MatchCase Or RichTextBoxFinds.WholeWord Or RichTextBoxFinds.Reverse))
                     richTextBox1.Select()
                     If richTextBox1.SelectionLength = 0 Then
                         MsgBox(textBox1.Text & " not found")
@@ -1282,7 +1284,7 @@ Partial Public Class Form1
                         MsgBox(textBox1.Text & " not found")
                     End If
                 ElseIf checkBox1.Checked = True And checkBox2.Checked = True Then
-                    selectFound(richTextBox1.Find(textBox1.Text, selectStart, RichTextBoxFinds.None))
+                    selectFound(richTextBox1.Find(textBox1.Text, selectStart, RichTextBoxFinds.MatchCase Or RichTextBoxFinds.WholeWord))
                     richTextBox1.Select()
                     If richTextBox1.SelectionLength = 0 Then
                         MsgBox(textBox1.Text & " not found")

@@ -105,7 +105,7 @@ Public Module Driver
                 click.Dispose()
                 answering = False
                 Try
-                    If TypeOf owner Is FileDialog AndAlso reply IsNot Nothing Then
+                    If TypeOf owner Is FileDialog AndAlso reply IsNot Nothing AndAlso reply <> "Cancel" Then
                         CType(Field(owner, "fileNameComboBox"), ComboBox).Text = reply
                         CType(Field(owner, "openSaveButton"), Button).PerformClick()
                     ElseIf TypeOf owner Is FolderBrowserDialog AndAlso reply IsNot Nothing Then

@@ -35,11 +35,20 @@ Public Class FindTests
                 main.nextButton.PerformClick()
                 main.textBox1.Text = "zebra"
                 main.findButton.PerformClick()
+                main.checkBox1.Checked = True
+                main.textBox1.Text = "two"
+                main.findButton.PerformClick()
+                found.Add(main.richTextBox1.SelectionStart)
+                main.checkBox1.Checked = False
+                main.textBox1.Text = "one"
+                main.richTextBox1.Select(23, 0)
+                main.previousButton.PerformClick()
+                found.Add(main.richTextBox1.SelectionStart)
                 Application.OpenForms.OfType(Of jpgText.FindForm).Single().Close()
                 Item(main, "Edit", "Find").PerformClick()
                 found.Add(Application.OpenForms.OfType(Of jpgText.FindForm).Count())
             End Sub, "Try", Page("find.jpg", 300, "Find"))
-        Assert.Equal({4, 12, 1}, found)
+        Assert.Equal({4, 12, 12, 8, 1}, found)
         Assert.Contains("one not found" & vbLf & "zebra not found", Said)
     End Sub
 End Class

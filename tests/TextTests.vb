@@ -33,11 +33,15 @@ Public Class TextTests
                 Converted(main)
                 Tool(main, "Save text").PerformClick()
                 Assert.True(main.saveFlag)
-            End Sub, "Try", Page("save.jpg", 300, "Saved words"), file)
-        Dim saved As New RichTextBox
-        saved.LoadFile(file)
-        Assert.StartsWith("{\rtf", IO.File.ReadAllText(file))
-        Assert.Contains("Saved words", saved.Text)
+                Assert.StartsWith("{\rtf", IO.File.ReadAllText(file))
+                Dim saved As New RichTextBox
+                saved.LoadFile(file)
+                Assert.Contains("Saved words", saved.Text)
+                IO.File.Delete(file)
+                main.richTextBox1.AppendText(" more")
+                Tool(main, "Save text").PerformClick()
+                Assert.False(main.saveFlag Or IO.File.Exists(file))
+            End Sub, "Try", Page("save.jpg", 300, "Saved words"), file, "Cancel")
     End Sub
 
     <Fact>
