@@ -679,7 +679,6 @@ Partial Public Class Form1
                 picturebox1.Image = bitmap2
                 imV = True
             End If
-            bitmap2 = bitmap2
         Else
             MsgBox("Operation cann't be performed")
         End If
@@ -717,7 +716,6 @@ Partial Public Class Form1
 
                 imV = True
             End If
-            bitmap2 = bitmap2
         Else
             MsgBox("Operation cann't be performed")
         End If
