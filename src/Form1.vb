@@ -6,7 +6,7 @@ Partial Public Class Form1
     Public fl As String
     Public fol As String
     ''' <summary>
-    ''' Lets the main window close while the text is unsaved. form2_FormClosing sets it after the
+    ''' Lets the main window close while the text is unsaved. textForm_FormClosing sets it after the
     ''' user answers the save prompt.
     ''' </summary>
     Dim meClosing As Boolean = False
@@ -141,8 +141,8 @@ Partial Public Class Form1
     ' Image Form
     Public imageFormOpen As Boolean = False
 
-    Private WithEvents Form4 As Form
-    Public WithEvents form2 As Form
+    Private WithEvents imageForm As Form
+    Public WithEvents textForm As Form
 
 
     ''' <summary>
@@ -151,18 +151,18 @@ Partial Public Class Form1
     Private Sub pictureForm()
 
 
-        Form4 = New Form
-        Form4.MdiParent = Me
-        Form4.AutoScroll = True
-        Form4.BackColor = System.Drawing.SystemColors.ControlDark
+        imageForm = New Form
+        imageForm.MdiParent = Me
+        imageForm.AutoScroll = True
+        imageForm.BackColor = System.Drawing.SystemColors.ControlDark
         picturebox1 = New PictureBox
         picturebox1.Location = New System.Drawing.Point(75, 0)
         picturebox1.Size = New System.Drawing.Size(1000, 1400)
         picturebox1.BackColor = System.Drawing.SystemColors.ControlDark
-        Form4.Icon = New System.Drawing.Icon(path & "\Icon\Form1.ico")
-        Form4.Controls.Add(picturebox1)
-        Form4.PerformLayout()
-        Form4.Show()
+        imageForm.Icon = New System.Drawing.Icon(path & "\Icon\Form1.ico")
+        imageForm.Controls.Add(picturebox1)
+        imageForm.PerformLayout()
+        imageForm.Show()
 
     End Sub
 
@@ -471,7 +471,7 @@ Partial Public Class Form1
         Try
             picturebox1.Location = New System.Drawing.Point(0, 0)
             ' The size is taken from the window once, at the time of the click.
-            picturebox1.Size = New Size(Form4.Width, Form4.Height)
+            picturebox1.Size = New Size(imageForm.Width, imageForm.Height)
             picturebox1.SizeMode = PictureBoxSizeMode.StretchImage
 
             ' Each view disables its own commands, so the current mode cannot be chosen again.
@@ -555,20 +555,20 @@ Partial Public Class Form1
                 strLayoutInfo = miLayout.Text & vbCrLf
                 textFont = miLayout.NumFonts
 
-                form2 = New Form
-                form2.MdiParent = Me
+                textForm = New Form
+                textForm.MdiParent = Me
                 richTextBox1 = New System.Windows.Forms.RichTextBox()
                 richTextBox1.Location = New System.Drawing.Point(0, 0)
                 richTextBox1.Size = New System.Drawing.Size(400, 400)
                 richTextBox1.Text = strLayoutInfo
                 richTextBox1.Anchor = System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left Or System.Windows.Forms.AnchorStyles.Right
-                form2.Size = New System.Drawing.Size(415, 435)
-                form2.Icon = New System.Drawing.Icon(path & "\Icon\Form1.ico")
-                form2.Controls.Add(richTextBox1)
-                form2.AutoScroll = True
-                form2.Text = "rtf Text"
-                form2.PerformLayout()
-                form2.Show()
+                textForm.Size = New System.Drawing.Size(415, 435)
+                textForm.Icon = New System.Drawing.Icon(path & "\Icon\Form1.ico")
+                textForm.Controls.Add(richTextBox1)
+                textForm.AutoScroll = True
+                textForm.Text = "rtf Text"
+                textForm.PerformLayout()
+                textForm.Show()
 
                 ' A fresh OCR result counts as unsaved, so closing the text window will ask to
                 ' save.
@@ -764,9 +764,9 @@ Partial Public Class Form1
     End Sub
 
     ''' <summary>
-    ''' Also raised when closeToolStripMenuItem_Click calls Form4.Close.
+    ''' Also raised when closeToolStripMenuItem_Click calls imageForm.Close.
     ''' </summary>
-    Private Sub Form4_FormClosed(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Form4.FormClosed
+    Private Sub imageForm_FormClosed(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles imageForm.FormClosed
         Try
             picturebox1.Image = Nothing
             miDoc.Close(False)
@@ -822,9 +822,9 @@ Partial Public Class Form1
         Try
             If textFormOpen = False Then
                 picturebox1.Image = Nothing
-                ' Closing raises Form4_FormClosed, which resets rotation state and the language
+                ' Closing raises imageForm_FormClosed, which resets rotation state and the language
                 ' box. The steps below run after that handler returns.
-                Form4.Close()
+                imageForm.Close()
 
                 miDoc.Close(False)
                 img = Nothing
@@ -872,7 +872,7 @@ Partial Public Class Form1
 
     Private Sub Nameimagewindow_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Nameimagewindow.Click
         Try
-            Form4.Activate()
+            imageForm.Activate()
         Catch myexception As Exception
             MsgBox(myexception.ToString)
         End Try
@@ -880,7 +880,7 @@ Partial Public Class Form1
 
     Private Sub Nametextwindow_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Nametextwindow.Click
         Try
-            form2.Activate()
+            textForm.Activate()
         Catch myexception As Exception
             MsgBox(myexception.ToString)
         End Try
@@ -1350,7 +1350,7 @@ Partial Public Class Form1
         End Try
     End Sub
 
-    Private Sub form2_FormClosing(ByVal sender As System.Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles form2.FormClosing
+    Private Sub textForm_FormClosing(ByVal sender As System.Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles textForm.FormClosing
         If saveFlag = False Then
             Dim msgg As MsgBoxResult
 
@@ -1409,7 +1409,7 @@ Partial Public Class Form1
     End Sub
 
     Private Sub Me_FormClosing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.FormClosing
-        ' The main window closes only when the text is saved, or when form2_FormClosing has set
+        ' The main window closes only when the text is saved, or when textForm_FormClosing has set
         ' meClosing. saveFlag starts True, so with no OCR text the window closes freely.
         If saveFlag = False And meClosing = False Then
             e.Cancel = True

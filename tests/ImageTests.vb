@@ -38,7 +38,7 @@ Public Class ImageWindowTests
                 Converted(main)
                 Item(main, "File", "Close Image").PerformClick()
                 Assert.Equal(2, main.MdiChildren.Length)
-                main.form2.Close()
+                main.textForm.Close()
                 Item(main, "File", "Close Image").PerformClick()
                 Assert.Empty(main.MdiChildren)
                 Assert.Equal("Select Language", Tool(main, "Select Language").Text)
