@@ -104,8 +104,8 @@ Partial Public Class Form1
 
     'Strechimage
     Public imRatio As Integer
-    Public xpixel As Integer
-    Public ypixel As Integer
+    Public xResolution As Integer
+    Public yResolution As Integer
     Public ximage As Integer
     Public yimage As Integer
 
@@ -129,8 +129,8 @@ Partial Public Class Form1
         ' size nor OCR'd.
         img = CType(miDoc.Images.Item(0), MODI.Image)
 
-        xpixel = img.XDPI
-        ypixel = img.YDPI
+        xResolution = img.XDPI
+        yResolution = img.YDPI
         ximage = img.PixelWidth
         yimage = img.PixelHeight
         ' The Double quotient is rounded to Integer. A 2550 x 3300 page gives 3300 / 2550 = 1.29,
@@ -403,7 +403,7 @@ Partial Public Class Form1
 
                     ' Either axis at or below 200 triggers the warning, so a page scanned at
                     ' exactly 200 ppi is still flagged.
-                    If (xpixel <= 200 Or ypixel <= 200) Then
+                    If (xResolution <= 200 Or yResolution <= 200) Then
                         MsgBox("For Better results the image should be scanned more than 200X200 ppi")
                     End If
 

@@ -60,7 +60,7 @@ Public Class Properties
 
         Me.resLabel.Location = New Point(5, 115)
         Me.resLabel.Size = New Size(475, 17)
-        Me.resLabel.Text = "Image resolution: " & CStr(Form1.xpixel) & " x " & CStr(Form1.ypixel) & " ppi"
+        Me.resLabel.Text = "Image resolution: " & CStr(Form1.xResolution) & " x " & CStr(Form1.yResolution) & " ppi"
 
         tabpage1.Controls.AddRange(New Control() {fileLabel, pathLabel, pathText, formateLabel, sizeLabel, resLabel})
         tabControl1.Controls.AddRange(New Control() {tabpage1})

@@ -6,7 +6,7 @@ Public Class ImageTests
                 Item(main, "File", "Open").PerformClick()
                 Dim picture = main.ActiveMdiChild.Controls.OfType(Of PictureBox).Single()
                 Assert.Equal(New Size(1600, 300), picture.Size)
-                Assert.Equal({300, 300, 1600, 300}, {main.xpixel, main.ypixel, main.ximage, main.yimage})
+                Assert.Equal({300, 300, 1600, 300}, {main.xResolution, main.yResolution, main.ximage, main.yimage})
                 Assert.Equal(file, Item(main, "Window", file).Text)
                 Assert.True(Item(main, "Tools", "Convert To Text").Enabled And Item(main, "File", "Propertise").Enabled And Item(main, "View", "Rotate +90°").Enabled)
                 Tool(main, "Open").PerformClick()
