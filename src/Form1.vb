@@ -1,10 +1,10 @@
 Imports System.IO
 Imports System.Drawing.Printing
 Partial Public Class Form1
-    Public strplace As Integer
+    Public separatorPlace As Integer
     Public dotplace As Integer
-    Public fl As String
-    Public fol As String
+    Public fileName As String
+    Public fileFormat As String
     ''' <summary>
     ''' Lets the main window close while the text is unsaved. textForm_FormClosing sets it after the
     ''' user answers the save prompt.
@@ -582,9 +582,9 @@ Partial Public Class Form1
                 ' InStrRev is 1-based and Substring is 0-based, so this skips the separator. For
                 ' "C:\scans\page.jpg", InStrRev gives 9 and Substring(9) gives "page.jpg". With no
                 ' separator, InStrRev gives 0 and the whole name is kept.
-                strplace = InStrRev(openFileName, System.IO.Path.DirectorySeparatorChar)
-                fl = openFileName.Substring(strplace)
-                Nametextwindow.Text = fl & " - Rtf Text"
+                separatorPlace = InStrRev(openFileName, System.IO.Path.DirectorySeparatorChar)
+                fileName = openFileName.Substring(separatorPlace)
+                Nametextwindow.Text = fileName & " - Rtf Text"
                 Nametextwindow.Visible = True
 
 

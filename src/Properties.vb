@@ -35,9 +35,9 @@ Public Class Properties
         ' InStrRev gives the 1-based position of the last separator (0 if none), so the 0-based
         ' Substring starts just after it. For "C:\a\b.jpg" the position is 5 and the name is
         ' "b.jpg". With no separator, the whole path is shown.
-        Form1.strplace = InStrRev(Form1.openFileName, System.IO.Path.DirectorySeparatorChar)
-        Form1.fl = Form1.openFileName.Substring(Form1.strplace)
-        fileLabel.Text = "File Name: " + Form1.fl
+        Form1.separatorPlace = InStrRev(Form1.openFileName, System.IO.Path.DirectorySeparatorChar)
+        Form1.fileName = Form1.openFileName.Substring(Form1.separatorPlace)
+        fileLabel.Text = "File Name: " + Form1.fileName
 
         Me.pathLabel.Location = New Point(5, 40)
         Me.pathLabel.Size = New Size(70, 17)
@@ -51,8 +51,8 @@ Public Class Properties
         ' The same 1-based to 0-based offset drops the dot itself: "C:\a\b.jpg" gives 7 and "jpg".
         ' With no dot, the whole path is shown.
         Form1.dotplace = InStrRev(Form1.openFileName, ".")
-        Form1.fol = Form1.openFileName.Substring(Form1.dotplace)
-        Me.formateLabel.Text = "File Formate: . " + Form1.fol
+        Form1.fileFormat = Form1.openFileName.Substring(Form1.dotplace)
+        Me.formateLabel.Text = "File Formate: . " + Form1.fileFormat
 
         Me.sizeLabel.Location = New Point(5, 90)
         Me.sizeLabel.Size = New Size(475, 17)
