@@ -122,7 +122,7 @@ Partial Public Class Form1
     ''' Opens the file in MODI and records its DPI and pixel size. The caller must close miDoc;
     ''' fileopen does this in its Finally block and reopens here when OCR runs.
     ''' </summary>
-    Sub OCR()
+    Sub openDocument()
         miDoc = New MODI.Document
         miDoc.Create(openFileName)
         ' Only the first page is read, so later pages of a multi-page TIFF are neither shown in
@@ -399,7 +399,7 @@ Partial Public Class Form1
                     Nameimagewindow.Text = openFileName
                     Nameimagewindow.Visible = True
 
-                    OCR()
+                    openDocument()
 
                     ' Either axis at or below 200 triggers the warning, so a page scanned at
                     ' exactly 200 ppi is still flagged.
@@ -422,7 +422,7 @@ Partial Public Class Form1
                     fileOpened = False
                 Finally
                     ' Runs on success and failure alike, so MODI does not keep the document open
-                    ' between steps. A load that failed before OCR() has no document to close.
+                    ' between steps. A load that failed before openDocument() has none to close.
                     If miDoc IsNot Nothing Then miDoc.Close(False)
                     img = Nothing
                 End Try
@@ -531,7 +531,7 @@ Partial Public Class Form1
                 Me.Cursor = Cursors.WaitCursor
                 ' The MODI document was closed after loading, so it is opened again here before
                 ' recognition.
-                OCR()
+                openDocument()
 
                 ' The language is checked after the document is opened, so this early exit closes
                 ' it. The Finally block still restores the cursor.
