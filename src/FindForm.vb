@@ -12,13 +12,13 @@ Public Class FindForm
         Form1.textBox1.Location = New Point(10, 10)
         Form1.textBox1.Size = New Size(145, 20)
 
-        Form1.checkBox1 = New CheckBox()
-        Form1.checkBox1.Location = New Point(10, 40)
-        Form1.checkBox1.Text = "Match case"
+        Form1.matchCaseBox = New CheckBox()
+        Form1.matchCaseBox.Location = New Point(10, 40)
+        Form1.matchCaseBox.Text = "Match case"
 
-        Form1.checkBox2 = New CheckBox()
-        Form1.checkBox2.Location = New Point(10, 65)
-        Form1.checkBox2.Text = "Whole word"
+        Form1.wholeWordBox = New CheckBox()
+        Form1.wholeWordBox.Location = New Point(10, 65)
+        Form1.wholeWordBox.Text = "Whole word"
 
         ' Form1.textBox1_TextChanged enables the buttons once there is text to find.
         Form1.findButton = New Button()
@@ -36,7 +36,7 @@ Public Class FindForm
         Form1.previousButton.Text = "Previous"
         Form1.previousButton.Enabled = False
 
-        Me.Controls.AddRange(New Control() {Form1.textBox1, Form1.checkBox1, Form1.checkBox2, Form1.findButton, Form1.nextButton, Form1.previousButton})
+        Me.Controls.AddRange(New Control() {Form1.textBox1, Form1.matchCaseBox, Form1.wholeWordBox, Form1.findButton, Form1.nextButton, Form1.previousButton})
     End Sub
 
     Private Sub FindForm_FormClosed(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.FormClosed

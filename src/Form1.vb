@@ -1127,8 +1127,8 @@ Partial Public Class Form1
 
 #Region "text box event "
     Public WithEvents textBox1 As TextBox
-    Public checkBox1 As CheckBox
-    Public checkBox2 As CheckBox
+    Public matchCaseBox As CheckBox
+    Public wholeWordBox As CheckBox
 
     Public WithEvents nextButton As Button
     Public WithEvents findButton As Button
@@ -1172,19 +1172,19 @@ Partial Public Class Form1
 
             ' Search and Select the first occurrence of text entered in textbox1
             If Not textBox1.Text Is Nothing Then
-                If checkBox1.Checked = True And checkBox2.Checked = False Then
+                If matchCaseBox.Checked = True And wholeWordBox.Checked = False Then
                     selectFound(richTextBox1.Find(textBox1.Text, RichTextBoxFinds.MatchCase))
                     richTextBox1.Select()
                     If richTextBox1.SelectionLength = 0 Then
                         MsgBox(textBox1.Text & " not found")
                     End If
-                ElseIf checkBox1.Checked = False And checkBox2.Checked = True Then
+                ElseIf matchCaseBox.Checked = False And wholeWordBox.Checked = True Then
                     selectFound(richTextBox1.Find(textBox1.Text, RichTextBoxFinds.WholeWord))
                     richTextBox1.Select()
                     If richTextBox1.SelectionLength = 0 Then
                         MsgBox(textBox1.Text & " not found")
                     End If
-                ElseIf checkBox1.Checked = True And checkBox2.Checked = True Then
+                ElseIf matchCaseBox.Checked = True And wholeWordBox.Checked = True Then
                     selectFound(richTextBox1.Find(textBox1.Text, RichTextBoxFinds.MatchCase Or RichTextBoxFinds.WholeWord))
                     richTextBox1.Select()
                     If richTextBox1.SelectionLength = 0 Then
@@ -1221,19 +1221,19 @@ Partial Public Class Form1
 
             'Searches for the text entered in the textbox1 
             If Not textBox1.Text Is Nothing Then
-                If checkBox1.Checked = True And checkBox2.Checked = False Then
+                If matchCaseBox.Checked = True And wholeWordBox.Checked = False Then
                     selectFound(richTextBox1.Find(textBox1.Text, 0, selectStart, RichTextBoxFinds.MatchCase Or RichTextBoxFinds.Reverse))
                     richTextBox1.Select()
                     If richTextBox1.SelectionLength = 0 Then
                         MsgBox(textBox1.Text & " not found")
                     End If
-                ElseIf checkBox1.Checked = False And checkBox2.Checked = True Then
+                ElseIf matchCaseBox.Checked = False And wholeWordBox.Checked = True Then
                     selectFound(richTextBox1.Find(textBox1.Text, 0, selectStart, RichTextBoxFinds.WholeWord Or RichTextBoxFinds.Reverse))
                     richTextBox1.Select()
                     If richTextBox1.SelectionLength = 0 Then
                         MsgBox(textBox1.Text & " not found")
                     End If
-                ElseIf checkBox1.Checked = True And checkBox2.Checked = True Then
+                ElseIf matchCaseBox.Checked = True And wholeWordBox.Checked = True Then
                     selectFound(richTextBox1.Find(textBox1.Text, 0, selectStart, RichTextBoxFinds.MatchCase Or RichTextBoxFinds.WholeWord Or RichTextBoxFinds.Reverse))
                     richTextBox1.Select()
                     If richTextBox1.SelectionLength = 0 Then
@@ -1269,19 +1269,19 @@ Partial Public Class Form1
             richTextBox1.Focus()
             'Searches for the text entered in the textbox1
             If Not textBox1.Text Is Nothing Then
-                If checkBox1.Checked = True And checkBox2.Checked = False Then
+                If matchCaseBox.Checked = True And wholeWordBox.Checked = False Then
                     selectFound(richTextBox1.Find(textBox1.Text, selectStart, RichTextBoxFinds.MatchCase))
                     richTextBox1.Select()
                     If richTextBox1.SelectionLength = 0 Then
                         MsgBox(textBox1.Text & " not found")
                     End If
-                ElseIf checkBox1.Checked = False And checkBox2.Checked = True Then
+                ElseIf matchCaseBox.Checked = False And wholeWordBox.Checked = True Then
                     selectFound(richTextBox1.Find(textBox1.Text, selectStart, RichTextBoxFinds.WholeWord))
                     richTextBox1.Select()
                     If richTextBox1.SelectionLength = 0 Then
                         MsgBox(textBox1.Text & " not found")
                     End If
-                ElseIf checkBox1.Checked = True And checkBox2.Checked = True Then
+                ElseIf matchCaseBox.Checked = True And wholeWordBox.Checked = True Then
                     selectFound(richTextBox1.Find(textBox1.Text, selectStart, RichTextBoxFinds.MatchCase Or RichTextBoxFinds.WholeWord))
                     richTextBox1.Select()
                     If richTextBox1.SelectionLength = 0 Then

@@ -25,21 +25,21 @@ Public Class FindTests
                 main.textBox1.Text = "two"
                 main.findButton.PerformClick()
                 found.Add(main.richTextBox1.SelectionStart)
-                main.checkBox1.Checked = True
+                main.matchCaseBox.Checked = True
                 main.findButton.PerformClick()
                 found.Add(main.richTextBox1.SelectionStart)
-                main.checkBox1.Checked = False
-                main.checkBox2.Checked = True
+                main.matchCaseBox.Checked = False
+                main.wholeWordBox.Checked = True
                 main.textBox1.Text = "one"
                 main.richTextBox1.Select(8, 3)
                 main.nextButton.PerformClick()
                 main.textBox1.Text = "zebra"
                 main.findButton.PerformClick()
-                main.checkBox1.Checked = True
+                main.matchCaseBox.Checked = True
                 main.textBox1.Text = "two"
                 main.findButton.PerformClick()
                 found.Add(main.richTextBox1.SelectionStart)
-                main.checkBox1.Checked = False
+                main.matchCaseBox.Checked = False
                 main.textBox1.Text = "one"
                 main.richTextBox1.Select(23, 0)
                 main.previousButton.PerformClick()
