@@ -127,7 +127,7 @@ Partial Public Class Form1
         miDoc.Create(openFileName)
         ' Only the first page is read, so later pages of a multi-page TIFF are neither shown in
         ' size nor OCR'd.
-        img = CType(miDoc.Images.Item(0), MODI.Image)
+        img = miDoc.Images.Item(0)
 
         xResolution = img.XDPI
         yResolution = img.YDPI

@@ -56,11 +56,11 @@ Public Class Properties
 
         Me.sizeLabel.Location = New Point(5, 90)
         Me.sizeLabel.Size = New Size(475, 17)
-        Me.sizeLabel.Text = "Image Size: " & CStr(Form1.ximage) & " x " & CStr(Form1.yimage) & " Pixels"
+        Me.sizeLabel.Text = "Image Size: " & Form1.ximage & " x " & Form1.yimage & " Pixels"
 
         Me.resLabel.Location = New Point(5, 115)
         Me.resLabel.Size = New Size(475, 17)
-        Me.resLabel.Text = "Image resolution: " & CStr(Form1.xResolution) & " x " & CStr(Form1.yResolution) & " ppi"
+        Me.resLabel.Text = "Image resolution: " & Form1.xResolution & " x " & Form1.yResolution & " ppi"
 
         tabpage1.Controls.AddRange(New Control() {fileLabel, pathLabel, pathText, formateLabel, sizeLabel, resLabel})
         tabControl1.Controls.AddRange(New Control() {tabpage1})
