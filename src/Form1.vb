@@ -1352,11 +1352,11 @@ Partial Public Class Form1
 
     Private Sub textForm_FormClosing(ByVal sender As System.Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles textForm.FormClosing
         If saveFlag = False Then
-            Dim msgg As MsgBoxResult
+            Dim answer As MsgBoxResult
 
-            msgg = MsgBox("Do you want to save the Text File?", MsgBoxStyle.YesNoCancel, "Save Text File")
+            answer = MsgBox("Do you want to save the Text File?", MsgBoxStyle.YesNoCancel, "Save Text File")
 
-            Select Case msgg
+            Select Case answer
                 Case MsgBoxResult.Yes
                     fileSave()
                     e.Cancel = True
